@@ -18,12 +18,12 @@ Public Module GlobalVariables
     End Property
 
     ''' <summary>
-    ''' newValue is the stored field, overwritten only when value differs by the default comparer;
+    ''' field is the stored value, overwritten only when value differs by the default comparer;
     ''' True reports that a change happened.
     ''' </summary>
-    Friend Function SetIfChanged(Of T)(value As T, ByRef newValue As T) As Boolean
-        If Not EqualityComparer(Of T).Default.Equals(value, newValue) Then
-            newValue = value
+    Friend Function SetIfChanged(Of T)(value As T, ByRef field As T) As Boolean
+        If Not EqualityComparer(Of T).Default.Equals(value, field) Then
+            field = value
             Return True
         Else
             Return False
