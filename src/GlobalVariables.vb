@@ -11,7 +11,7 @@ Public Module GlobalVariables
             Return _TestVariable
         End Get
         Set(value As String)
-            If SetIfChanged(Of String)(value, _TestVariable) Then
+            If SetIfChanged(value, _TestVariable) Then
                 RaiseEvent PropertyChanged("TestVariable", value)
             End If
         End Set
